@@ -376,7 +376,8 @@ Public Class F_Main
     Private Sub DGV_LayerNamesResult_SelectionChanged(sender As Object, e As EventArgs) Handles DGV_LayerNamesResult.SelectionChanged
         ' CurrentRow is Nothing while the grid is empty or being cleared.
         If Me.DGV_LayerNamesResult.CurrentRow Is Nothing Then Exit Sub
-        Dim tLayerName As String = Me.DGV_LayerNamesResult.CurrentRow.Cells(1).Value.ToString
+        ' Under Mono a row is selected while it is added, before its values are set.
+        Dim tLayerName As String = Convert.ToString(Me.DGV_LayerNamesResult.CurrentRow.Cells(1).Value)
         'get controls in group-panel and setSelect
         Dim tCharPos As Integer = 1
         ' Each group gets the start of its segment, advancing by its character count in panel
@@ -688,6 +689,13 @@ Public Class F_Main
         releaseActiveDrawing(False)
     End Sub
 
+
+    ''' <summary>
+    ''' Closes a database that getDatabase read; Nothing is passed over.
+    ''' </summary>
+    Private Sub closeDatabase(ByVal DB As Teigha.DatabaseServices.Database)
+        If Not DB Is Nothing Then DB.Dispose()
+    End Sub
 
     Private Function getTemplateFullFileName() As String
         Dim tPath As String = My.Computer.FileSystem.CombinePath(pConfigBaseDir, COMB_ConfigDB_SubDirName.Text)

@@ -30,11 +30,11 @@ Public Class LayerStrukturDialogLoad
                 ' set default TORTERIOAcadAppsPath 
                 Dim rPath1 As String = System.Reflection.Assembly.GetExecutingAssembly().Location
                 ' Strips the file name, then two more folders, so the stored path is three levels
-                ' above the assembly file: "C:\A\B\C\D\X.dll" gives "C:\A\B". Each step needs a
-                ' backslash to be present.
-                Dim rPath2 As String = Left(rPath1, rPath1.LastIndexOf("\"))
-                Dim rPath3 As String = Left(rPath2, rPath2.LastIndexOf("\"))
-                Dim rPath4 As String = Left(rPath3, rPath3.LastIndexOf("\"))
+                ' above the assembly file: "C:\A\B\C\D\X.dll" gives "C:\A\B". Each step needs the
+                ' platform's directory separator to be present.
+                Dim rPath2 As String = Left(rPath1, rPath1.LastIndexOf(IO.Path.DirectorySeparatorChar))
+                Dim rPath3 As String = Left(rPath2, rPath2.LastIndexOf(IO.Path.DirectorySeparatorChar))
+                Dim rPath4 As String = Left(rPath3, rPath3.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 ' The trailing backslash lets callers append a file or folder name directly.
                 My.Settings.TORTERIOAcadAppsPath = rPath4 & "\"
 
@@ -60,6 +60,26 @@ Public Class LayerStrukturDialogLoad
     'Initialize Module Commands
     Public Class LayerStrukturDialogCommands
 		Private Shared firstLoadActive As Boolean = True
+
+		''' <summary>
+		''' Opens the window modeless, a new one on the first call or when the last one was closed,
+		''' and shows the errors its loading reported.
+		''' </summary>
+		<CommandMethod("OBMETRO")>
+		Public Sub OBMETRO()
+			Dim tMsgID As Long = TORTERIOTools.TORTERIOMessaging.MessagesLastID(TORTERIOTools.TORTERIOMessaging.MsgTypes.All)
+			If firstLoadActive OrElse pAppFormObj.IsDisposed Then pAppFormObj = New F_Main
+			firstLoadActive = False
+			pAppFormObj.Show()
+			If TORTERIOTools.TORTERIOMessaging.MessagesErrOccured(tMsgID) Then TORTERIOTools.TORTERIOMessaging.MessagesShow(tMsgID, TORTERIOTools.TORTERIOMessaging.MsgTypes.All, Nothing, False, False, False)
+		End Sub
 	End Class
+
+	''' <summary>
+	''' Closes the window when one is open.
+	''' </summary>
+	Friend Shared Sub myFinalize()
+		If Not pAppFormObj Is Nothing AndAlso Not pAppFormObj.IsDisposed Then pAppFormObj.Close()
+	End Sub
 
 End Class
