@@ -101,7 +101,7 @@ Friend Module Plugin
 End Module
 
 ''' <summary>
-''' Each test starts from an empty config base, the default settings and the sample drawing, and
+''' Each test starts from an empty config base and the default settings, and
 ''' ends with the plug-in unloaded and its windows closed.
 ''' </summary>
 Public MustInherit Class PluginTest
@@ -110,10 +110,13 @@ Public MustInherit Class PluginTest
     Protected Sub New()
         If Directory.Exists(ConfigBase) Then Directory.Delete(ConfigBase, True)
         Directory.CreateDirectory(ConfigBase)
-        Settings.ConfigDB_Directory = "ConfigDB"
-        Settings.Language_CombListIndex = 0
-        Settings.ConfigDB_SubDirNameLast = ""
-        Settings.ConfigDB_SubDirTemplateDwg = ""
+        ' a user who has saved nothing yet: the tests' own user settings folder goes
+        For Each tCompany As String In Directory.GetDirectories(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
+            For Each tDir As String In Directory.GetDirectories(tCompany, "TORTERIOObmeTro.Tests*")
+                Directory.Delete(tDir, True)
+            Next
+        Next
+        Settings.Reload()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
