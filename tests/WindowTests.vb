@@ -128,6 +128,7 @@ Public Class WindowTests
         tWindow.COMB_ConfigDB_SubDirName.SelectedItem = "Other"
         tWindow.COMB_TemplateDrawing.SelectedItem = "O2.dwg"
         tWindow.COMB_Language.SelectedIndex = 1
+        Assert.Same(tWindow, start())
         tWindow.Close()
 
         Settings.Reload()
