@@ -111,9 +111,9 @@ Public MustInherit Class PluginTest
         If Directory.Exists(ConfigBase) Then Directory.Delete(ConfigBase, True)
         Directory.CreateDirectory(ConfigBase)
         ' a user who has saved nothing yet: the tests' own user settings folder goes
-        For Each tCompany As String In Directory.GetDirectories(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
-            For Each tDir As String In Directory.GetDirectories(tCompany, "TORTERIOObmeTro.Tests*")
-                Directory.Delete(tDir, True)
+        For Each tCompany As DirectoryInfo In Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)).GetDirectories()
+            For Each tDir As DirectoryInfo In tCompany.GetDirectories("TORTERIOObmeTro.Tests*")
+                tDir.Delete(True)
             Next
         Next
         Settings.Reload()
