@@ -142,6 +142,8 @@ Public Class F_Main
                     TORTERIOTools.TORTERIOMessaging.MessageAdd("Error reading/evaluating data in ConfigSubDirectory '" & tFullName & "'",
                     "TORTERIO.ObmeTro.F_Main.createStructure030_fillLayerstructure", Nothing, TORTERIOTools.TORTERIOMessaging.MsgTypes.All, False, Nothing)
                     createStructure030_fillLayerstructure = False
+                    ' The finalized one is dropped, so that choosing its folder again reads it anew.
+                    pDbAccess = Nothing
                 End If
             End If
             ' Groups are rebuilt only for a new DBAccess or when a reset is asked for. Otherwise
@@ -154,6 +156,8 @@ Public Class F_Main
                     Dim tUC As UC_LayerGroup = PAN_LayerGroups.Controls(0)
                     RemoveHandler tUC.LayerGroup.LayerGroup_Changed, AddressOf LayerGroupContentChanged
                     PAN_LayerGroups.Controls.RemoveAt(0)
+                    tUC.LayerGroup.myFinalize()
+                    tUC.Dispose()
                 Loop
                 ' Group IDs are probed from 1 upward and the first invalid one ends the scan. IDs
                 ' must therefore be consecutive, and at most 99 groups are built.
@@ -478,7 +482,6 @@ Public Class F_Main
         If tTemplateDB Is Nothing Then
             TORTERIOTools.TORTERIOMessaging.MessageAdd("Error getting/reading TemplateFile",
                     "TORTERIO.ObmeTro.F_Main.CMD_LayerCreate_Click", Nothing, TORTERIOTools.TORTERIOMessaging.MsgTypes.Warning, False, Nothing)
-            tNochttoRelease = True
         Else
             trActTemplate = tTemplateDB.TransactionManager.StartTransaction()
             tTemplateLayerTableId = tTemplateDB.LayerTableId
@@ -520,11 +523,12 @@ Public Class F_Main
         ' All created layers are committed together. The template transaction is closed only
         ' afterwards, because template-based layers are copied from records opened in it.
         Me.releaseActiveDrawing(True)
-        'close transaction of Template
+        'close transaction and database of Template
         If Not trActTemplate Is Nothing Then
             trActTemplate.Dispose()
             trActTemplate = Nothing
         End If
+        closeDatabase(tTemplateDB)
 
         'aktualisieren
         Me.createStructure040_fillLayerResults()
@@ -710,9 +714,10 @@ Public Class F_Main
         getDatabase = Nothing
 
         If My.Computer.FileSystem.FileExists(FileName) Then
+            Dim tDatabase As Teigha.DatabaseServices.Database = Nothing
             Try
                 'open Drawing
-                Dim tDatabase As New Teigha.DatabaseServices.Database(False, True)
+                tDatabase = New Teigha.DatabaseServices.Database(False, True)
                 ' The file is opened read-only and shared for reading.
                 tDatabase.ReadDwgFile(FileName, FileOpenMode.OpenForReadAndReadShare,
                     False, Nothing)
@@ -723,6 +728,7 @@ Public Class F_Main
             Catch eX As System.Exception
                 TORTERIOTools.TORTERIOMessaging.MessageAdd("Error reading DWG-File '" & FileName & "'",
                     "TORTERIO.ObmeTro.F_Main.getDatabase", eX, TORTERIOTools.TORTERIOMessaging.MsgTypes.All, False, Nothing)
+                closeDatabase(tDatabase)
                 getDatabase = Nothing
             End Try
 

@@ -50,6 +50,15 @@ Friend Module Plugin
     End Function
 
     ''' <summary>
+    ''' A config folder that is listed, but whose tables hold one table each and so can't be read.
+    ''' </summary>
+    Friend Sub writeBrokenConfig(Name As String)
+        For Each tFile As String In Directory.GetFiles(writeConfig(Name, "T1.dwg"), "T_Lay*.xml")
+            File.WriteAllText(tFile, "<ObmeTro><T_X><LayerPartSTR>X</LayerPartSTR></T_X></ObmeTro>")
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Opens a drawing of these thawed layers as the active document; the first is current.
     ''' </summary>
     Friend Function openDrawing(ParamArray Layers() As String) As Database

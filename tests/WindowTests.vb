@@ -96,9 +96,14 @@ Public Class WindowTests
     <Fact>
     Public Sub LanguageCombo_RebuildsPanelsAndResultsInEnglish()
         writeConfig("Std", "T1.dwg")
+        writeBrokenConfig("Broken")
+        Settings.ConfigDB_SubDirNameLast = "Std"
         openDrawing("0")
         Dim tWindow As F_Main = start()
 
+        ' an unreadable config chosen and left again leaves Std's panels to rebuild
+        tWindow.COMB_ConfigDB_SubDirName.SelectedItem = "Broken"
+        tWindow.COMB_ConfigDB_SubDirName.SelectedItem = "Std"
         tWindow.COMB_Language.SelectedIndex = 1
         Assert.Equal(2, tWindow.PAN_LayerGroups.Controls.Count)
         Assert.Equal("Door,Wall", String.Join(",", group(tWindow, 1).DGV_LayerParts.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value)))
@@ -146,10 +151,7 @@ Public Class WindowTests
         Assert.Contains("No ConfigBaseDir found", shownMessages())
 
         Settings.ConfigDB_Directory = "ConfigDB"
-        Dim tDir As String = writeConfig("Broken", "T1.dwg")
-        For Each tFile As String In Directory.GetFiles(tDir, "T_Lay*.xml")
-            File.WriteAllText(tFile, "<ObmeTro><T_X><LayerPartSTR>X</LayerPartSTR></T_X></ObmeTro>")
-        Next
+        writeBrokenConfig("Broken")
         Dim tWindow As F_Main = start()
         Assert.Contains("Error reading/evaluating data in ConfigSubDirectory", shownMessages())
         Assert.Equal(0, tWindow.PAN_LayerGroups.Controls.Count)
