@@ -451,25 +451,25 @@ Public Class F_Main
     Private Sub CMD_LayerCreate_Click(sender As Object, e As EventArgs) Handles CMD_LayerCreate.Click
         Dim tMsgIDLast As Long = TORTERIOTools.TORTERIOMessaging.MessagesLastID(TORTERIOTools.TORTERIOMessaging.MsgTypes.All)
         '
-        Dim tNochttoRelease As Boolean = True
+        Dim tProceed As Boolean = True
         If Me.DGV_LayerNamesResult.SelectedRows Is Nothing OrElse _
             Me.DGV_LayerNamesResult.SelectedRows.Count = 0 Then
             TORTERIOTools.TORTERIOMessaging.MessageAdd("No Layer(s) selected in Layerlist",
                 "TORTERIO.ObmeTro.F_Main.CMD_LayerCreate_Click", Nothing, TORTERIOTools.TORTERIOMessaging.MsgTypes.All, False, Nothing)
-            tNochttoRelease = False
+            tProceed = False
         End If
 
         ' This connection is made even when no row is selected. The release below runs on every
         ' path and closes it.
         Dim tDBactiveDWG As Teigha.DatabaseServices.Database = Me.connectToActiveDrawing(True)
 
-        If tNochttoRelease Then
+        If tProceed Then
             'connect
             tDBactiveDWG = Me.connectToActiveDrawing(True)
             If tDBactiveDWG Is Nothing OrElse pTrAct Is Nothing Then
                 TORTERIOTools.TORTERIOMessaging.MessageAdd("Error connecting to active Drawing",
                     "TORTERIO.ObmeTro.F_Main.CMD_LayerCreate_Click", Nothing, TORTERIOTools.TORTERIOMessaging.MsgTypes.All, False, Nothing)
-                tNochttoRelease = False
+                tProceed = False
             End If
         End If
 
@@ -488,7 +488,7 @@ Public Class F_Main
         End If
 
 
-        If tNochttoRelease Then
+        If tProceed Then
             'walk through each selected layername and try to add it to the currently active drawing
             For Each tRow As DataGridViewRow In Me.DGV_LayerNamesResult.SelectedRows
                 Dim tLayerName As String = tRow.Cells(1).Value.ToString
