@@ -241,19 +241,19 @@ Public Class F_Main
                     ' characters the second group is tested from position 2.
                     Dim tCharPos As Integer = 0
                     Dim tNameShort As String = ""
-                    Dim tNameLangu As String = ""
+                    Dim tNameLong As String = ""
                     ' A name is listed only if every group matches its own segment. Panel order
                     ' must be segment order, and the first mismatch rejects the name.
                     For Each tLG As UC_LayerGroup In Me.PAN_LayerGroups.Controls
                         Dim tLGshort As String = ""
-                        Dim tLGlangu As String = ""
-                        If tLG.LayerMatches(tLayerName, tCharPos, tLGshort, tLGlangu) Then
+                        Dim tLGlong As String = ""
+                        If tLG.LayerMatches(tLayerName, tCharPos, tLGshort, tLGlong) Then
                             ' Each short text gets the five-character prefix "  |  " and each long
                             ' text a two-character line break, which Mid(…, 6) and Mid(…, 3) strip
                             ' again below. Groups "A" and "B" build "  |  A  |  B", shown as "A  |
                             ' B".
                             tNameShort = tNameShort & "  |  " & tLGshort
-                            tNameLangu = tNameLangu & vbCrLf & tLGlangu
+                            tNameLong = tNameLong & vbCrLf & tLGlong
                         Else
                             tMatch = False
                             Exit For
@@ -261,7 +261,7 @@ Public Class F_Main
                         tCharPos += tLG.LayerGroupCharCount
                     Next
                     If tMatch Then
-                        Me.DGV_LayerNamesResult.Rows.Add(tIsUsed, tLayerName, Mid(tNameShort, 6), Mid(tNameLangu, 3))
+                        Me.DGV_LayerNamesResult.Rows.Add(tIsUsed, tLayerName, Mid(tNameShort, 6), Mid(tNameLong, 3))
                     End If
                 Next
                 'add tooltip-text to column 3
