@@ -320,7 +320,7 @@ Public Class F_Main
             ' exception lands in the Catch and no layers are returned.
             Try
                 'are we getting the layers from the Active-Drawing?
-                Dim IsSelectedDrawing As Boolean = AcadDocDB.Filename = ActiveDB.Filename
+                Dim IsActiveDrawing As Boolean = AcadDocDB.Filename = ActiveDB.Filename
                 'Get The Required Items From The Manager
                 tTransaction = AcadDocDB.TransactionManager.StartTransaction
                 '
@@ -331,7 +331,7 @@ Public Class F_Main
                     If tLayerTableRecordObjID.IsValid AndAlso tLayerTableRecordObjID.IsErased = False Then
                         Dim tLayerTabRec As LayerTableRecord = TORTERIOAcadConn.TORTERIOAcTools.getObjectByObjectID( _
                             tTransaction, tLayerTableRecordObjID, OpenMode.ForRead)
-                        If IsSelectedDrawing Then
+                        If IsActiveDrawing Then
                             ' The layer name is also the Collection key. Keys compare
                             ' case-insensitively, and a duplicate throws, ending the scan in the
                             ' Catch with the layers gathered so far.
