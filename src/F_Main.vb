@@ -785,18 +785,18 @@ Public Class F_Main
         getlayerTabRec = Nothing
         Try
             'open SymbolTable
-            Dim tTabRecord As SymbolTable = TrAct.GetObject(LayTabID, OpenMode.ForRead, True, True)
+            Dim tLayTab As SymbolTable = TrAct.GetObject(LayTabID, OpenMode.ForRead, True, True)
             'Check And Return LayerTableRecord
-            If tTabRecord.Has(LayName) Then
+            If tLayTab.Has(LayName) Then
                 'try best guess
-                Dim tLaRe As DBObject = TrAct.GetObject(tTabRecord(LayName), OpenMode.ForRead, True, True)
+                Dim tLaRe As DBObject = TrAct.GetObject(tLayTab(LayName), OpenMode.ForRead, True, True)
                 ' Erased records are opened too, so Has and the name lookup can land on an erased
                 ' entry. The loop then searches for a live record of that name.
                 If Not tLaRe Is Nothing AndAlso tLaRe.IsErased = False Then
                     getlayerTabRec = tLaRe
                 Else
                     'walk and find layer
-                    For Each tLaRecID As ObjectId In tTabRecord
+                    For Each tLaRecID As ObjectId In tLayTab
                         Dim tLayTabRec As SymbolTableRecord = tLaRecID.GetObject(OpenMode.ForRead, True, True)
                         ' Case and surrounding blanks are ignored, so " Wall " matches "WALL".
                         ' This is reached only after Has found the name.
